@@ -1,0 +1,261 @@
+Imports System.Runtime.InteropServices
+
+''' <summary>
+''' Module-wide state: liste and ton hold the saved senders and their tones, and smss, smst and smsd
+''' hold the sender, text and date of unread messages.
+''' </summary>
+Module Module1
+    Public liste() As Object
+    Public ton() As Object
+    Public smss() As Object
+    Public smst() As Object
+    Public smsd() As Object
+    Public interceptor1 As Microsoft.WindowsMobile.PocketOutlook.MessageInterception.MessageInterceptor
+    Public cy1 As Boolean
+    Public Sub initsprache()
+        cerun402.readSprache()
+    End Sub
+
+    Public Sub lesenX()
+
+        ' A missing or unreadable file raises no error here, so cy1 keeps its previous value.
+        On Error Resume Next
+
+
+
+
+        Pfad = apath()
+
+        Dim lesen9 As IO.StreamReader
+
+        lesen9 = IO.File.OpenText(Pfad & "settings.txt")
+
+
+        cy1 = lesen9.ReadLine()
+
+        lesen9.Close()
+
+    End Sub
+
+    Public Sub speichernX()
+
+        On Error Resume Next
+
+
+        Pfad = apath()
+
+        Dim schreib2 As IO.StreamWriter
+        schreib2 = IO.File.CreateText(Pfad & "settings.txt")
+
+        ' The Boolean is written as text, and lesenX turns that text back into cy1.
+        schreib2.WriteLine(cy1)
+
+        schreib2.Flush()
+        schreib2.Close()
+
+    End Sub
+
+    Public Sub lesen()
+
+        On Error Resume Next
+
+
+        Pfad = apath()
+
+        Dim lesen9 As IO.StreamReader
+
+        lesen9 = IO.File.OpenText(Pfad & "settings.ini")
+
+        cerun402.c2 = CBool(lesen9.ReadLine())
+
+        lesen9.Close()
+
+    End Sub
+
+
+    Public Sub smsx()
+
+        On Error Resume Next
+
+
+        cerun402.mouse(11)
+
+
+
+        ReDim smss(0)
+        ReDim smst(0)
+        ReDim smsd(0)
+
+        Dim cnt As Object
+
+        Dim cn As New InTheHand.WindowsMobile.PocketOutlook.OutlookSession
+
+        Dim inboxSms1 = cn.SmsAccount.Inbox
+
+
+        Dim sms As InTheHand.WindowsMobile.PocketOutlook.SmsMessage
+        For Each sms In inboxSms1
+
+            Dim statusx = sms.Read
+
+            ' The list file is read again for every inbox message, read or unread.
+            lesenliste()
+
+            If (statusx = False) Then
+                cnt = cnt + 1
+                Dim senderx As String
+                Dim betreffx As String
+                Dim sendername As Object
+
+                sendername = sms.From.Name.ToString
+                senderx = sms.From.Address.ToString
+
+
+
+                Dim datumzeit1 As String
+
+                ' Received is split into parts and parsed back through culture-formatted text, so
+                ' fractions of a second are dropped.
+                datumzeit1 = DateSerial(sms.Received.Year, sms.Received.Month, sms.Received.Day) & " " & TimeSerial(sms.Received.Hour, sms.Received.Minute, sms.Received.Second)
+
+                Dim datex As Date
+
+
+                datex = Convert.ToDateTime(datumzeit1)
+
+                Dim datez As String
+
+                datez = datex.ToString
+
+                betreffx = sms.Body.ToString
+
+                ' Index 0 is never filled. cnt starts as Nothing, so the first unread message
+                ' lands at index 1 and the last at cnt.
+                ReDim Preserve smss(cnt)
+                ReDim Preserve smst(cnt)
+                ReDim Preserve smsd(cnt)
+
+                smss(cnt) = senderx
+                smst(cnt) = betreffx
+                smsd(cnt) = datez
+
+                Dim myrichtig1 As String
+                Dim myrichtig2 As String
+
+
+                myrichtig1 = smss(cnt)
+
+                For i = 0 To maxx - 1
+
+
+
+                    myrichtig2 = liste(i)
+
+                    ' Case-insensitive substring test, not equality: the entry "1234" matches the
+                    ' address "+49 1231234". The first matching entry wins.
+                    If InStr(LCase(myrichtig1), LCase(myrichtig2)) Then
+
+                        ' Update writes the read flag back to the store; without it only the
+                        ' in-memory object changes.
+                        sms.Read = True
+                        sms.Update()
+
+                        Exit For
+                    End If
+
+                Next
+
+            End If
+            sms.Dispose()
+
+        Next
+
+        inboxSms1 = Nothing
+        cn.Dispose()
+
+
+        cerun402.mouse(0)
+
+    End Sub
+
+    Public Sub smscheck(ByVal absender As String)
+
+        On Error Resume Next
+
+        lesenliste()
+
+        Dim myrichtig2 As String
+
+        ' The inner test uses absender, not smss(i2). The first pass, i2 = smss.Length - 1,
+        ' decides whether the dialog opens, so nnn gets the highest index.
+        For i2 = smss.Length - 1 To 0 Step -1
+
+            For i = 0 To maxx - 1
+
+                myrichtig2 = liste(i)
+
+
+
+                If InStr(LCase(absender), LCase(myrichtig2)) Then
+
+                    cerun402.nnn = i2
+                    cerun402.mmm = i
+
+                    Dim fx As New Form3
+                    fx.ShowDialog()
+                    cerun402.fx1.Show()
+
+                    ' The application exits only when cerun402.test is False after the dialog
+                    ' closes.
+                    If cerun402.test = False Then
+
+                        GC.Collect()
+                        Application.Exit()
+
+                    End If
+
+                    Exit Sub
+
+                End If
+
+
+            Next
+
+        Next
+
+    End Sub
+
+    Public Sub lesenliste()
+
+        On Error Resume Next
+
+        Pfad = apath()
+
+        Dim maxl As Object
+
+        Dim lese1 As IO.StreamReader
+        lese1 = IO.File.OpenText(Pfad & "settings.dat")
+
+        maxl = lese1.ReadLine()
+        maxx = maxl
+
+        ' ReDim makes maxl + 1 slots, but only 0 to maxl - 1 are filled. The file holds the count,
+        ' then that many "sender;tone" lines, then one line read into dropfile.
+        ReDim liste(maxl)
+        ReDim ton(maxl)
+        Dim zeilen() As String
+
+        For i = 0 To maxl - 1
+            ' A line without ";" fails at zeilen(1); On Error Resume Next skips that, so the
+            ' sender is kept and ton(i) stays empty.
+            zeilen = (lese1.ReadLine).Split(";")  'rest einlesen und in zeilen() speichern
+            liste(i) = zeilen(0)
+            ton(i) = zeilen(1)
+        Next
+
+        dropfile = lese1.ReadLine
+
+        lese1.Close()
+
+    End Sub
+End Module
