@@ -76,9 +76,9 @@ ByVal lpWindowName As String) As Int32
 
     Function apath() As Object
         Dim c
-        ' CodeBase points at the running executable, so this is its folder, always ending in a
+        ' Location is the running executable, so this is its folder, always ending in a
         ' backslash.
-        c = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase)
+        c = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
         If Mid(c, Len(c)) <> "\" Then
             apath = c & "\"
         Else

@@ -33,8 +33,8 @@ Module power
     Public Const POWER_FORCE As Integer = &H1000
 
     Public Sub displayON()
-        Dim bstate As String = Nothing
-        ' The state name is Nothing, so the power state comes from the flags alone. POWER_FORCE
+        Dim bstate As String = ""
+        ' The state name is empty, so the power state comes from the flags alone. POWER_FORCE
         ' makes the change without asking running applications.
         SetSystemPowerState(bstate, POWER_STATE_ON, POWER_FORCE)
     End Sub

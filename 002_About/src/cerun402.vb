@@ -113,7 +113,7 @@ Module cerun402
 
     Public Function apath()
         Dim path
-        path = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase)
+        path = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location)
         ' Adds a trailing backslash so callers can append a file name, e.g. \Programs\App becomes
         ' \Programs\App\.
         If Mid(path, Len(path)) <> "\" Then

@@ -1,0 +1,2 @@
+Public Class TreeList
+End Class
