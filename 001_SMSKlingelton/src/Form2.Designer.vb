@@ -46,37 +46,37 @@ Partial Class Form2
         '
         'Label1
         '
-        Me.Label1.Location = New System.Drawing.Point(4, 8)
+        Me.Label1.Location = New System.Drawing.Point(4, 4)
         Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(232, 18)
+        Me.Label1.Size = New System.Drawing.Size(232, 24)
         Me.Label1.Text = "Absender:"
         '
         'TextBox1
         '
-        Me.TextBox1.Location = New System.Drawing.Point(4, 26)
+        Me.TextBox1.Location = New System.Drawing.Point(4, 28)
         Me.TextBox1.Name = "TextBox1"
         Me.TextBox1.Size = New System.Drawing.Size(232, 21)
         Me.TextBox1.TabIndex = 0
         '
         'Label2
         '
-        Me.Label2.Location = New System.Drawing.Point(4, 56)
+        Me.Label2.Location = New System.Drawing.Point(4, 58)
         Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(232, 18)
+        Me.Label2.Size = New System.Drawing.Size(232, 24)
         Me.Label2.Text = "Ton:"
         '
         'TextBox2
         '
-        Me.TextBox2.Location = New System.Drawing.Point(4, 74)
+        Me.TextBox2.Location = New System.Drawing.Point(4, 82)
         Me.TextBox2.Name = "TextBox2"
-        Me.TextBox2.Size = New System.Drawing.Size(200, 21)
+        Me.TextBox2.Size = New System.Drawing.Size(196, 21)
         Me.TextBox2.TabIndex = 1
         '
         'Button1
         '
-        Me.Button1.Location = New System.Drawing.Point(208, 74)
+        Me.Button1.Location = New System.Drawing.Point(204, 82)
         Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(28, 21)
+        Me.Button1.Size = New System.Drawing.Size(32, 24)
         Me.Button1.TabIndex = 2
         Me.Button1.Text = "..."
         '

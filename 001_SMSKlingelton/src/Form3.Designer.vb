@@ -40,44 +40,44 @@ Partial Class Form3
         'Label1
         '
         Me.Label1.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Bold)
-        Me.Label1.Location = New System.Drawing.Point(4, 8)
+        Me.Label1.Location = New System.Drawing.Point(4, 4)
         Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(232, 18)
+        Me.Label1.Size = New System.Drawing.Size(232, 24)
         '
         'Label2
         '
         Me.Label2.Location = New System.Drawing.Point(4, 28)
         Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(232, 18)
+        Me.Label2.Size = New System.Drawing.Size(232, 24)
         '
         'TextBox1
         '
         Me.TextBox1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
                     Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.TextBox1.Location = New System.Drawing.Point(4, 50)
+        Me.TextBox1.Location = New System.Drawing.Point(4, 54)
         Me.TextBox1.Multiline = True
         Me.TextBox1.Name = "TextBox1"
         Me.TextBox1.ReadOnly = True
         Me.TextBox1.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
-        Me.TextBox1.Size = New System.Drawing.Size(232, 180)
+        Me.TextBox1.Size = New System.Drawing.Size(232, 176)
         Me.TextBox1.TabIndex = 0
         '
         'Label4
         '
         Me.Label4.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.Label4.Location = New System.Drawing.Point(4, 240)
+        Me.Label4.Location = New System.Drawing.Point(4, 236)
         Me.Label4.Name = "Label4"
-        Me.Label4.Size = New System.Drawing.Size(60, 18)
+        Me.Label4.Size = New System.Drawing.Size(60, 24)
         Me.Label4.Text = "Eintrag:"
         '
         'Label3
         '
         Me.Label3.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Label3.Location = New System.Drawing.Point(64, 240)
+        Me.Label3.Location = New System.Drawing.Point(64, 236)
         Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(172, 18)
+        Me.Label3.Size = New System.Drawing.Size(172, 24)
         '
         'Form3
         '
