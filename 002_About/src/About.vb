@@ -95,7 +95,7 @@ Public Class About
         Dim inl As System.IO.StreamReader
         Dim item1
         Dim dateiname
-        dateiname = Pfad & "About.ini"
+        dateiname = Pfad & "about.ini"
         inl = System.IO.File.OpenText(dateiname)
         ' The file holds one value per line: product name, version, purchase code.
         item1 = inl.ReadLine
