@@ -33,4 +33,20 @@ Public Class AboutTests
              End Sub)
     End Sub
 
+    <Fact>
+    Sub About_Buttons_AskThePhoneToOpenTheSiteAndTheFrameworkVersion()
+        NeuesTelefon()
+        Schreibe("About.ini", "SMS Klingelton [Demo]", "1.5", "")
+        Dim aus = Gestartete(Sub() Lauf(AddressOf Ok,
+                                           Sub()
+                                               Using a As New About.About
+                                                   a.Show()
+                                                   a.Button2.PerformClick()
+                                                   a.Button3.PerformClick()
+                                               End Using
+                                           End Sub))
+        Assert.Equal({"CreateProcess: iexplore.exe http://www.torvirel.example/",
+                      "CreateProcess: \windows\cgacutil.exe"}, aus)
+    End Sub
+
 End Class

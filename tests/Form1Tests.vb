@@ -102,6 +102,22 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Sub InboxMailInternet_AskThePhoneToStartTheirPrograms()
+        NeuesTelefon()
+        Dim aus = Gestartete(Sub() Lauf(AddressOf Ok,
+                                           Sub()
+                                               Using f = Gestartet()
+                                                   f.MenuItem7.PerformClick()
+                                                   f.MenuItem10.PerformClick()
+                                                   f.MenuItem11.PerformClick()
+                                               End Using
+                                           End Sub))
+        Assert.Equal({"CreateProcess: windows\tmail.exe",
+                      "CreateProcess: iexplore.exe " & Ordner.TrimEnd("/"c) & "\mail-en.htm",
+                      "CreateProcess: iexplore.exe http://www.torvirel.example/en"}, aus)
+    End Sub
+
+    <Fact>
     Sub Info_StartsAboutWithAboutIni_ElseShowsAMessage()
         NeuesTelefon()
         Lauf(AddressOf Ok,

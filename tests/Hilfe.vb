@@ -106,6 +106,24 @@ Module Hilfe
         Assert.True(bis())
     End Sub
 
+    Declare Function dup Lib "libc" (ByVal fd As Integer) As Integer
+    Declare Function dup2 Lib "libc" (ByVal alt As Integer, ByVal neu As Integer) As Integer
+
+    ' What the coredll stand-in's CreateProcessW writes on standard error while body runs (other
+    ' native code, X and Gtk, may write there too).
+    Function Gestartete(ByVal body As Action) As String()
+        Dim alt = dup(2)
+        Using datei = File.Create(Pfad("stderr.txt"))
+            dup2(datei.SafeFileHandle.DangerousGetHandle().ToInt32(), 2)
+        End Using
+        Try
+            body()
+        Finally
+            dup2(alt, 2)
+        End Try
+        Return Zeilen("stderr.txt").Where(Function(z) z.StartsWith("CreateProcess: ")).Select(Function(z) z.TrimEnd()).ToArray()
+    End Function
+
     Function Gestartet() As Form1
         Dim f As New Form1
         f.Show()
