@@ -37,7 +37,7 @@ Public Class AboutTests
     Sub About_Buttons_AskThePhoneToOpenTheSiteAndTheFrameworkVersion()
         NeuesTelefon()
         Schreibe("About.ini", "SMS Klingelton [Demo]", "1.5", "")
-        Dim aus = Gestartete(Sub() Lauf(AddressOf Ok,
+        Dim aus = Startaufrufe(Sub() Lauf(AddressOf Ok,
                                            Sub()
                                                Using a As New About.About
                                                    a.Show()

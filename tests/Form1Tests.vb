@@ -104,7 +104,7 @@ Public Class Form1Tests
     <Fact>
     Sub InboxMailInternet_AskThePhoneToStartTheirPrograms()
         NeuesTelefon()
-        Dim aus = Gestartete(Sub() Lauf(AddressOf Ok,
+        Dim aus = Startaufrufe(Sub() Lauf(AddressOf Ok,
                                            Sub()
                                                Using f = Gestartet()
                                                    f.MenuItem7.PerformClick()

@@ -111,7 +111,7 @@ Module Hilfe
 
     ' What the coredll stand-in's CreateProcessW writes on standard error while body runs (other
     ' native code, X and Gtk, may write there too).
-    Function Gestartete(ByVal body As Action) As String()
+    Function Startaufrufe(ByVal body As Action) As String()
         Dim alt = dup(2)
         Using datei = File.Create(Pfad("stderr.txt"))
             dup2(datei.SafeFileHandle.DangerousGetHandle().ToInt32(), 2)
