@@ -61,6 +61,7 @@ Public Class MessagingTests
     Sub TestPlayback_PlaysTheEntrysTone_AndKeepsRunning()
         NeuesTelefon()
         ZweiEintraege("fehlt.mp3")
+        Schreibe("sms.txt", "0;2026-12-15 10:31:00;+4912345;Anna;Hallo", "0;2026-12-15 10:32:00;+4955555;Eve;fremd")
         Dim aus = Lauf(AddressOf Antwort,
              Sub()
                  Using f = Gestartet()
@@ -73,6 +74,8 @@ Public Class MessagingTests
                  End Using
              End Sub)
         Assert.Equal({"4912345", "4970000"}, Alarme.Select(Function(a) a(3)))
+        ' Each entry shows its own sender's unread message; the second has none.
+        Assert.Equal({"+4912345", ""}, Alarme.Select(Function(a) a(0)))
         ' The second entry's tone file does not exist: nothing plays.
         Assert.Equal("WMPLib: playing " & Pfad("a.mp3") & vbLf & "WMPLib: stopped " & Pfad("a.mp3") & vbLf, aus.Replace(vbCr, ""))
     End Sub

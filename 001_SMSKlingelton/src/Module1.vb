@@ -186,8 +186,8 @@ Module Module1
 
         Dim myrichtig2 As String
 
-        ' The inner test uses absender, not smss(i2). The first pass, i2 = smss.Length - 1,
-        ' decides whether the dialog opens, so nnn gets the highest index.
+        ' nnn gets the highest index whose sender matches the same entry as absender; index 0 is
+        ' the empty slot, so a test playback without such a message still opens the dialog.
         For i2 = smss.Length - 1 To 0 Step -1
 
             For i = 0 To maxx - 1
@@ -196,13 +196,14 @@ Module Module1
 
 
 
-                If InStr(LCase(absender), LCase(myrichtig2)) Then
+                If InStr(LCase(absender), LCase(myrichtig2)) AndAlso (i2 = 0 OrElse InStr(LCase(smss(i2)), LCase(myrichtig2))) Then
 
                     cerun402.nnn = i2
                     cerun402.mmm = i
 
                     Dim fx As New Form3
                     fx.ShowDialog()
+                    fx.Dispose()
                     cerun402.fx1.Show()
 
                     ' The application exits only when cerun402.test is False after the dialog
