@@ -194,7 +194,7 @@ ByVal lpWindowName As String) As Int32
         Dim n As String = ""
         ' The value is read as UTF-16 little-endian and stops at the first two-byte zero. For
         ' example, bytes 41 00 42 00 00 00 give "AB".
-        For i As Int32 = 0 To cbValBufLen
+        For i As Int32 = 0 To UBound(value1) \ 2
             If value1(i * 2 + 1) = 0 And value1(i * 2) = 0 Then Exit For
             n = n + ChrW(value1(i * 2 + 1) * 256 + value1(i * 2))
         Next
@@ -250,10 +250,11 @@ ByVal lpWindowName As String) As Int32
     Public Function datei3(ByVal dateipfad As String) As String
         On Error Resume Next
         Dim i
-        ' Scanning down while overwriting leaves the earliest dot, so "a.b.mp3" gives "b.mp3".
+        ' Scanning down, the first dot found is the last one, so "a.b.mp3" gives "mp3".
         For i = Len(dateipfad) - 1 To 1 Step -1
             If Mid(dateipfad, i, 1) = "." Then
                 datei3 = Mid(dateipfad, i + 1, Len(dateipfad))
+                Exit For
             End If
         Next
         If datei3 = " " Then

@@ -52,14 +52,14 @@ Module RegEdit
         ByVal lpReserved As Int32, ByVal lpType As Int32, ByRef lpData As Int32, ByVal lpcbData As Int32) As Int32
     ' LONG
     Public Declare Function RegQueryValueExLong Lib "Coredll" Alias "RegQueryValueExW" (ByVal hkey As Int32, ByVal lpValueName As String, _
-            ByVal lpReserved As Int32, ByVal lpType As Int32, ByRef lpData As Int32, ByVal lpcbData As Int32) As Int32
+            ByVal lpReserved As Int32, ByRef lpType As Int32, ByRef lpData As Int32, ByRef lpcbData As Int32) As Int32
 
     Public Declare Function RegSetValueExLong Lib "Coredll" Alias "RegSetValueExW" (ByVal hkey As Int32, ByVal lpValueName As String, _
         ByVal Reserved As Int32, ByVal dwType As Int32, ByVal lpValue As Int32, ByVal cbData As Int32) As Int32
 
     ' STRING
-    Public Declare Function RegQueryValueExString Lib "Coredll" Alias "RegQueryValueExW" (ByVal hkey As Int32, ByVal lpValueName As String, _
-        ByVal lpReserved As Int32, ByVal lpType As Int32, <MarshalAs(UnmanagedType.AnsiBStr)> ByRef lpData As String, ByVal lpcbData As Int32) As Int32
+    Public Declare Unicode Function RegQueryValueExString Lib "Coredll" Alias "RegQueryValueExW" (ByVal hkey As Int32, ByVal lpValueName As String, _
+        ByVal lpReserved As Int32, ByRef lpType As Int32, ByVal lpData As String, ByRef lpcbData As Int32) As Int32
     ''' <summary>
     ''' lpValue is ByRef, so the API gets a pointer to the Int32 rather than its value.
     ''' </summary>
@@ -137,7 +137,7 @@ Module RegEdit
 
         ' Decodes UTF-16LE: the low byte is at i*2 and the high byte at i*2+1, so 41 00 gives "A".
         ' It stops at the first 00 00 character.
-        For i = 0 To dwBufSize
+        For i = 0 To UBound(Buff) \ 2
             If Buff(i * 2 + 1) = 0 And Buff(i * 2) = 0 Then Exit For
             itm = itm & ChrW(Buff(i * 2 + 1) * 256 + Buff(i * 2))
         Next i
@@ -166,16 +166,15 @@ Module RegEdit
                     vValue = CStr(lValue)
                 End If
             Case REG_SZ
-                sValue = String.Empty
+                sValue = Space(cch \ 2)
                 lrc = RegQueryValueExString(lhKey, szValueName, 0&, _
                     lType, sValue, cch)
 
-                MsgBox(sValue)
-
                 If lrc = ERROR_SUCCESS Then
-                    ' The length kept is cch - 1, also stored in the module-wide LenValue.
-                    vValue = Mid(sValue, 1, cch - 1)
-                    LenValue = cch - 1
+                    ' cch counts bytes with the terminator; the length kept is cch \ 2 - 1
+                    ' characters, also stored in the module-wide LenValue.
+                    vValue = Mid(sValue, 1, cch \ 2 - 1)
+                    LenValue = cch \ 2 - 1
                 Else
                     vValue = CStr(0)
                 End If

@@ -70,7 +70,7 @@ Module cerun402
     Public Const NOTIFICATION_EVENT_TZ_CHANGE As Integer = 12
 
     Declare Function GetSystemPowerStatusEx Lib "coredll" _
-       (ByRef lpSystemPowerStatus As SYSTEM_POWER_STATUS) As Integer
+       (ByRef lpSystemPowerStatus As SYSTEM_POWER_STATUS, ByVal fUpdate As Boolean) As Integer
 
     ''' <summary>
     ''' Field order and sizes must match the native structure, because GetSystemPowerStatusEx fills
@@ -197,7 +197,7 @@ Module cerun402
 
     Function getBattProzent() As Short
         Dim x As SYSTEM_POWER_STATUS
-        GetSystemPowerStatusEx(x)
+        GetSystemPowerStatusEx(x, True)
         ' The value is 0 to 100, or 255 when the charge is unknown.
         Return x.BatteryPercent
     End Function
