@@ -65,7 +65,7 @@ Public Class Form1Tests
                  End Using
              End Sub)
         Assert.Contains("'4912345'", Meldungen(1))
-        Assert.Equal({"1", "4970000;" & Pfad("b.mp3")}, Zeilen("settings.dat"))
+        Assert.Equal({"1", "4970000;" & Pfad("b.mp3"), ""}, Zeilen("settings.dat"))
     End Sub
 
     <Fact>
@@ -79,7 +79,7 @@ Public Class Form1Tests
                  f.MenuItem4.PerformClick()
                  Assert.True(f.IsDisposed)
              End Sub)
-        Assert.Equal({"1", "4970000;" & Pfad("b.mp3")}, Zeilen("settings.dat"))
+        Assert.Equal({"1", "4970000;" & Pfad("b.mp3"), ""}, Zeilen("settings.dat"))
     End Sub
 
     <Fact>

@@ -26,7 +26,7 @@ Public Class Form2Tests
                      ok = True
                      eingabe = {"4912345", "/a.mp3"}
                      f.MenuItem3.PerformClick()
-                     Assert.Equal({"1", "4912345;/a.mp3"}, Zeilen("settings.dat"))
+                     Assert.Equal({"1", "4912345;/a.mp3", ""}, Zeilen("settings.dat"))
                      eingabe = {"4970000", "/b.mp3"}
                      f.MenuItem3.PerformClick()
                      eingabe = {"", "/c.mp3"}
@@ -38,7 +38,7 @@ Public Class Form2Tests
                      Assert.Equal({"4912345;/a.mp3", "4970000;/b.mp3"}, Eintraege(f))
                  End Using
              End Sub)
-        Assert.Equal({"2", "4912345;/a.mp3", "4970000;/b.mp3"}, Zeilen("settings.dat"))
+        Assert.Equal({"2", "4912345;/a.mp3", "4970000;/b.mp3", ""}, Zeilen("settings.dat"))
     End Sub
 
     <Fact>
@@ -58,7 +58,7 @@ Public Class Form2Tests
                      Assert.Equal({"4912345;/a.mp3", "4970000;/c.mp3"}, Eintraege(f))
                  End Using
              End Sub)
-        Assert.Equal({"2", "4912345;/a.mp3", "4970000;/c.mp3"}, Zeilen("settings.dat"))
+        Assert.Equal({"2", "4912345;/a.mp3", "4970000;/c.mp3", ""}, Zeilen("settings.dat"))
     End Sub
 
 End Class

@@ -253,6 +253,7 @@ Public Class Form1
             ax = ListView1.Items(i).Text & ";" & ListView1.Items(i).SubItems(1).Text
             datei.WriteLine(ax)
         Next
+        datei.WriteLine(dropfile)
         datei.Flush()
         datei.Close()
     End Sub
