@@ -156,7 +156,7 @@ Module cerun402
     Sub mailTorvirel()
         Dim X
         Dim Autor
-        Dim ZZ
+        Dim ZZ = vbCrLf
         Dim name As System.Reflection.AssemblyName = System.Reflection.Assembly.GetExecutingAssembly().GetName()
         Autor = name.Name
         If Sprache = 0 Then
