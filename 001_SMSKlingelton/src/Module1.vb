@@ -26,14 +26,14 @@ Module Module1
 
         Pfad = apath()
 
-        Dim lesen9 As IO.StreamReader
+        Dim datei As IO.StreamReader
 
-        lesen9 = IO.File.OpenText(Pfad & "settings.txt")
+        datei = IO.File.OpenText(Pfad & "settings.txt")
 
 
-        cy1 = lesen9.ReadLine()
+        cy1 = datei.ReadLine()
 
-        lesen9.Close()
+        datei.Close()
 
     End Sub
 
@@ -44,14 +44,14 @@ Module Module1
 
         Pfad = apath()
 
-        Dim schreib2 As IO.StreamWriter
-        schreib2 = IO.File.CreateText(Pfad & "settings.txt")
+        Dim datei As IO.StreamWriter
+        datei = IO.File.CreateText(Pfad & "settings.txt")
 
         ' The Boolean is written as text, and lesenX turns that text back into cy1.
-        schreib2.WriteLine(cy1)
+        datei.WriteLine(cy1)
 
-        schreib2.Flush()
-        schreib2.Close()
+        datei.Flush()
+        datei.Close()
 
     End Sub
 
@@ -62,13 +62,13 @@ Module Module1
 
         Pfad = apath()
 
-        Dim lesen9 As IO.StreamReader
+        Dim datei As IO.StreamReader
 
-        lesen9 = IO.File.OpenText(Pfad & "settings.ini")
+        datei = IO.File.OpenText(Pfad & "settings.ini")
 
-        cerun402.c2 = CBool(lesen9.ReadLine())
+        cerun402.c2 = CBool(datei.ReadLine())
 
-        lesen9.Close()
+        datei.Close()
 
     End Sub
 
@@ -88,13 +88,13 @@ Module Module1
 
         Dim cnt As Object
 
-        Dim cn As New InTheHand.WindowsMobile.PocketOutlook.OutlookSession
+        Dim session As New InTheHand.WindowsMobile.PocketOutlook.OutlookSession
 
-        Dim inboxSms1 = cn.SmsAccount.Inbox
+        Dim inbox = session.SmsAccount.Inbox
 
 
         Dim sms As InTheHand.WindowsMobile.PocketOutlook.SmsMessage
-        For Each sms In inboxSms1
+        For Each sms In inbox
 
             Dim statusx = sms.Read
 
@@ -105,27 +105,24 @@ Module Module1
                 cnt = cnt + 1
                 Dim senderx As String
                 Dim betreffx As String
-                Dim sendername As Object
-
-                sendername = sms.From.Name.ToString
                 senderx = sms.From.Address.ToString
 
 
 
-                Dim datumzeit1 As String
+                Dim datumzeit As String
 
                 ' Received is split into parts and parsed back through culture-formatted text, so
                 ' fractions of a second are dropped.
-                datumzeit1 = DateSerial(sms.Received.Year, sms.Received.Month, sms.Received.Day) & " " & TimeSerial(sms.Received.Hour, sms.Received.Minute, sms.Received.Second)
+                datumzeit = DateSerial(sms.Received.Year, sms.Received.Month, sms.Received.Day) & " " & TimeSerial(sms.Received.Hour, sms.Received.Minute, sms.Received.Second)
 
-                Dim datex As Date
+                Dim datum As Date
 
 
-                datex = Convert.ToDateTime(datumzeit1)
+                datum = Convert.ToDateTime(datumzeit)
 
                 Dim datez As String
 
-                datez = datex.ToString
+                datez = datum.ToString
 
                 betreffx = sms.Body.ToString
 
@@ -139,21 +136,21 @@ Module Module1
                 smst(cnt) = betreffx
                 smsd(cnt) = datez
 
-                Dim myrichtig1 As String
-                Dim myrichtig2 As String
+                Dim adresse As String
+                Dim eintrag As String
 
 
-                myrichtig1 = smss(cnt)
+                adresse = smss(cnt)
 
                 For i = 0 To maxx - 1
 
 
 
-                    myrichtig2 = liste(i)
+                    eintrag = liste(i)
 
                     ' Case-insensitive substring test, not equality: the entry "1234" matches the
                     ' address "+49 1231234". The first matching entry wins.
-                    If InStr(LCase(myrichtig1), LCase(myrichtig2)) Then
+                    If InStr(LCase(adresse), LCase(eintrag)) Then
 
                         ' Update writes the read flag back to the store; without it only the
                         ' in-memory object changes.
@@ -170,8 +167,8 @@ Module Module1
 
         Next
 
-        inboxSms1 = Nothing
-        cn.Dispose()
+        inbox = Nothing
+        session.Dispose()
 
 
         cerun402.mouse(0)
@@ -184,7 +181,7 @@ Module Module1
 
         lesenliste()
 
-        Dim myrichtig2 As String
+        Dim eintrag As String
 
         ' nnn gets the highest index whose sender matches the same entry as absender; index 0 is
         ' the empty slot, so a test playback without such a message still opens the dialog.
@@ -192,11 +189,11 @@ Module Module1
 
             For i = 0 To maxx - 1
 
-                myrichtig2 = liste(i)
+                eintrag = liste(i)
 
 
 
-                If InStr(LCase(absender), LCase(myrichtig2)) AndAlso (i2 = 0 OrElse InStr(LCase(smss(i2)), LCase(myrichtig2))) Then
+                If InStr(LCase(absender), LCase(eintrag)) AndAlso (i2 = 0 OrElse InStr(LCase(smss(i2)), LCase(eintrag))) Then
 
                     cerun402.nnn = i2
                     cerun402.mmm = i
@@ -234,10 +231,10 @@ Module Module1
 
         Dim maxl As Object
 
-        Dim lese1 As IO.StreamReader
-        lese1 = IO.File.OpenText(Pfad & "settings.dat")
+        Dim datei As IO.StreamReader
+        datei = IO.File.OpenText(Pfad & "settings.dat")
 
-        maxl = lese1.ReadLine()
+        maxl = datei.ReadLine()
         maxx = maxl
 
         ' ReDim makes maxl + 1 slots, but only 0 to maxl - 1 are filled. The file holds the count,
@@ -249,14 +246,14 @@ Module Module1
         For i = 0 To maxl - 1
             ' A line without ";" fails at zeilen(1); On Error Resume Next skips that, so the
             ' sender is kept and ton(i) stays empty.
-            zeilen = (lese1.ReadLine).Split(";")  'rest einlesen und in zeilen() speichern
+            zeilen = (datei.ReadLine).Split(";")  'rest einlesen und in zeilen() speichern
             liste(i) = zeilen(0)
             ton(i) = zeilen(1)
         Next
 
-        dropfile = lese1.ReadLine
+        dropfile = datei.ReadLine
 
-        lese1.Close()
+        datei.Close()
 
     End Sub
 End Module
