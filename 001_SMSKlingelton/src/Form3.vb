@@ -3,14 +3,14 @@ Public Class Form3
     Private player As New WMPLib.WindowsMediaPlayer
 
     Private Sub Form3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' A test playback may have no message at nnn; the entry's tone still plays.
+        ' A test playback may have no message at smsIndex; the entry's tone still plays.
         On Error Resume Next
         initsprache()
-        Label1.Text = smss(nnn)
-        Label2.Text = smsd(nnn)
-        TextBox1.Text = smst(nnn)
-        Label3.Text = liste(mmm)
-        player.URL = ton(mmm)
+        Label1.Text = smss(smsIndex)
+        Label2.Text = smsd(smsIndex)
+        TextBox1.Text = smst(smsIndex)
+        Label3.Text = liste(listenIndex)
+        player.URL = ton(listenIndex)
         player.controls.play()
     End Sub
 

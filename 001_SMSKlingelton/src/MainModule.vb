@@ -158,8 +158,8 @@ ByVal lpWindowName As String) As Int32
             For i = 0 To maxx - 1
                 gen = liste(i)
                 If InStr(LCase(usn), LCase(gen)) <> 0 Then
-                    nnn = index
-                    mmm = i
+                    smsIndex = index
+                    listenIndex = i
                     Dim Ga As New Form3
                     Ga.ShowDialog()
                     Exit Sub

@@ -183,8 +183,8 @@ Module Module1
 
         Dim eintrag As String
 
-        ' nnn gets the highest index whose sender matches the same entry as absender; index 0 is
-        ' the empty slot, so a test playback without such a message still opens the dialog.
+        ' smsIndex gets the highest index whose sender matches the same entry as absender; index 0
+        ' is the empty slot, so a test playback without such a message still opens the dialog.
         For i2 = smss.Length - 1 To 0 Step -1
 
             For i = 0 To maxx - 1
@@ -195,8 +195,8 @@ Module Module1
 
                 If InStr(LCase(absender), LCase(eintrag)) AndAlso (i2 = 0 OrElse InStr(LCase(smss(i2)), LCase(eintrag))) Then
 
-                    cerun402.nnn = i2
-                    cerun402.mmm = i
+                    cerun402.smsIndex = i2
+                    cerun402.listenIndex = i
 
                     Dim fx As New Form3
                     fx.ShowDialog()

@@ -133,8 +133,8 @@ Module cerun402
     Public lx1 As ListView
     Public subfolder(), subfgolder2() As Object
     Public nx As Object
-    Public nnn As Integer
-    Public mmm As Integer
+    Public smsIndex As Integer
+    Public listenIndex As Integer
     Public cx1, test, editx As Boolean
 
     Sub main()
