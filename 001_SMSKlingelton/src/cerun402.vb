@@ -174,25 +174,23 @@ Module cerun402
         ' NOTIFICATION_EVENT_NONE, which removes the program's event registrations.
         On Error Resume Next
         If para = True Then
-            Dim bs4 = CeRunAppAtEvent(Dateiname, NOTIFICATION_EVENT_WAKEUP)
+            CeRunAppAtEvent(Dateiname, NOTIFICATION_EVENT_WAKEUP)
         End If
         If para = False Then
-            Dim bs4 = CeRunAppAtEvent(Dateiname, 0)
+            CeRunAppAtEvent(Dateiname, NOTIFICATION_EVENT_NONE)
 
         End If
     End Sub
 
     Sub SoftReset()
-        ' The device is reset only when the user answers Yes; 7 is the No result, and closing the
-        ' box any other way also goes on to the reset.
+        ' Only No keeps the device from the reset; closing the box any other way also goes on to it.
         Dim msg1 As Object
         If Sprache = 0 Then msg1 = "Wollen Sie jetzt ein Softreset durchführen?"
         If Sprache = 1 Then msg1 = "Would you like perform a softreset now?"
         Dim antwort = MsgBox(msg1, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Softreset...")
-        If antwort = 7 Then Exit Sub
+        If antwort = MsgBoxResult.No Then Exit Sub
         Dim aw As Long
-        Dim ergebnis As Boolean
-        ergebnis = KernelIoControl(&H101003C, "", 0, "", 0, aw)
+        KernelIoControl(&H101003C, "", 0, "", 0, aw)
     End Sub
 
     Function getBattProzent() As Short
@@ -206,11 +204,11 @@ Module cerun402
         ' Only the four MB_ICON values pass through. Any other value leaves x empty, which is
         ' passed as 0.
         Dim x
-        If MB = &H10 Then x = &H10
-        If MB = &H20 Then x = &H20
-        If MB = &H30 Then x = &H30
-        If MB = &H40 Then x = &H40
-        Dim w = MessageBeep(x)
+        If MB = MB_ICONHAND Then x = MB_ICONHAND
+        If MB = MB_ICONQUESTION Then x = MB_ICONQUESTION
+        If MB = MB_ICONEXCLAMATION Then x = MB_ICONEXCLAMATION
+        If MB = MB_ICONASTERISK Then x = MB_ICONASTERISK
+        MessageBeep(x)
     End Sub
 
     Function datei8(ByVal dateipfad As Object) As Object
@@ -293,9 +291,6 @@ Module cerun402
                           "Version: " & ver & x & _
                           msg2 & x & aw
         End If
-        Dim asmName As Reflection.AssemblyName
-        asmName = New Reflection.AssemblyName
-        Dim name = asmName.Name
         MsgBox(mitteilung0, MsgBoxStyle.Information, "Info...")
     End Sub
 
@@ -325,7 +320,7 @@ Module cerun402
     Sub mouse(ByVal strState As Object)
         On Error Resume Next
         ' Only the value 11 shows the wait cursor; any other value restores the default cursor.
-        If strState = NOTIFICATION_EVENT_WAKEUP Then
+        If strState = 11 Then
             System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
         Else
             System.Windows.Forms.Cursor.Current = Cursors.Default
@@ -376,7 +371,7 @@ Module cerun402
 
     Sub openMail(ByVal URL)
         URL = "mailto:" & URL
-        Dim mt As Object = CreateProcess("iexplore", URL, 0, 0, 0, 0, 0, 0, 0, 0)
+        CreateProcess("iexplore", URL, 0, 0, 0, 0, 0, 0, 0, 0)
     End Sub
 
     Sub ControlPanel(ByVal Option1, ByVal Option2)
