@@ -386,11 +386,11 @@ Public Class Form1
     Sub autostart()
         On Error Resume Next
         Pfad = apath()
-        Dim ver, f1, f2, f4
+        Dim aktiv, f1, f2, f4
         f1 = "\windows\autostart\sms icon.lnk"
         f2 = "\windows\startup\sms icon.lnk"
-        ver = CheckBox1.Checked
-        If ver = True Then
+        aktiv = CheckBox1.Checked
+        If aktiv = True Then
             f4 = Pfad & "sms icon.exe"
             ' The shortcut line has the form "<length>#"<path>". The length counts both quotes, so
             ' a 20-character path gives "22#" followed by the quoted path.

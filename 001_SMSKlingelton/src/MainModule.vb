@@ -92,33 +92,31 @@ ByVal lpWindowName As String) As Int32
         ' Each call starts the arrays afresh. Slot 0 stays empty and messages fill from index 1.
         ReDim smss(0), smst(0), smsd(0)
         Dim anzahl
-        Dim app As New OutlookSession
-        Dim inbox As Object = app.SmsAccount.Inbox
+        Dim session As New OutlookSession
+        Dim inbox As Object = session.SmsAccount.Inbox
         Dim msg As SmsMessage
         Dim x As Object
-        Dim usx, z0, c, aa As String
+        Dim usx, inhalt, c, adresse As String
         Dim index
         Dim dd As String
-        Dim telephone
         Dim gen1 As String
-        Dim yyy As Date
+        Dim datum As Date
         For Each msg In inbox
             x = msg.Read
             lesenliste()
             If x = False Then
                 anzahl = anzahl + 1
-                telephone = msg.From.Name.ToString
-                aa = msg.From.Address.ToString
+                adresse = msg.From.Address.ToString
                 ' The date is rebuilt without fractions of a second, and dd holds it in the
                 ' current culture's format.
                 c = (DateSerial(msg.Received.Year, msg.Received.Month, msg.Received.Day) & " " & TimeSerial(msg.Received.Hour, msg.Received.Minute, msg.Received.Second))
-                yyy = Convert.ToDateTime(c)
-                dd = yyy.ToString
-                z0 = msg.Body.ToString
+                datum = Convert.ToDateTime(c)
+                dd = datum.ToString
+                inhalt = msg.Body.ToString
 
                 ReDim Preserve smss(anzahl), smst(anzahl), smsd(anzahl)
-                smss(anzahl) = aa
-                smst(anzahl) = z0
+                smss(anzahl) = adresse
+                smst(anzahl) = inhalt
                 smsd(anzahl) = dd
 
                 usx = smss(anzahl)
@@ -141,7 +139,7 @@ ByVal lpWindowName As String) As Int32
         Next
 
         inbox = Nothing
-        app.Dispose()
+        session.Dispose()
         mouse(0)
     End Sub
 
@@ -160,8 +158,8 @@ ByVal lpWindowName As String) As Int32
                 If InStr(LCase(usn), LCase(gen)) <> 0 Then
                     smsIndex = index
                     listenIndex = i
-                    Dim Ga As New Form3
-                    Ga.ShowDialog()
+                    Dim fx As New Form3
+                    fx.ShowDialog()
                     Exit Sub
                 End If
             Next
