@@ -55,7 +55,7 @@ Public Class About
     ''' with the current year.
     ''' </summary>
     Public Function textx()
-        Dim enter, jahr, textw, textwe
+        Dim enter, jahr, textw
         enter = Chr(13) & Chr(10)
         jahr = Year(Now)
         If Sprache = 0 Then
@@ -69,7 +69,6 @@ Public Class About
             If Share = False Then textw = textw & "Internet:" & enter
             If Share = False Then textw = textw & "www.torvirel.example" & enter
             textw = textw & "© " & jahr & " Torvirel"
-            textwe = textw
             Label3.Text = "© " & jahr & " www.torvirel.example"
         Else
 
@@ -83,10 +82,9 @@ Public Class About
             If Share = False Then textw = textw & "Internet:" & enter
             If Share = False Then textw = textw & "www.torvirel.example/asp/en" & enter
             textw = textw & "© " & jahr & " Torvirel"
-            textwe = textw
             Label3.Text = "© " & jahr & " www.torvirel.example"
         End If
-        Return textwe
+        Return textw
     End Function
     Public Sub lesen()
         ' Any failing statement is skipped, so a missing or short about.ini leaves the fields

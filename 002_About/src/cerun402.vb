@@ -144,13 +144,9 @@ Module cerun402
 
         On Error Resume Next
 
-        Dim exe As String
-        Dim option1 As String
-        exe = Dateiname
-        option1 = optionx
         ' Returns nonzero when the process started; no process information is requested, so the
         ' new process cannot be waited on here.
-        Shellx = CreateProcess(exe, option1, 0, 0, 0, 0, 0, 0, 0, 0)
+        Shellx = CreateProcess(Dateiname, optionx, 0, 0, 0, 0, 0, 0, 0, 0)
     End Function
 
     Sub mailTorvirel()
@@ -180,9 +176,8 @@ Module cerun402
     End Sub
 
     Sub openMail(ByVal URL)
-        Dim mX
         URL = "mailto:" & URL
-        mX = CreateProcess("iexplore", URL, 0, 0, 0, 0, 0, 0, 0, 0)
+        CreateProcess("iexplore", URL, 0, 0, 0, 0, 0, 0, 0, 0)
     End Sub
 
     Function VersionOS() As String
